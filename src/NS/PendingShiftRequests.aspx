@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="PendingShiftRequests.aspx.vb"
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="PendingShiftRequests.aspx.vb"
     Inherits="NS_PendingShiftRequests" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
@@ -13,10 +13,15 @@
         {
             cursor: pointer;
         }
+        #UpdatePanel1
+        {
+            height: 100%;
+        }
     </style>
     <link href="../CSS/jquery-DT-pagination.css" rel="stylesheet" type="text/css" />
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet"
         type="text/css" />
+    <script src="../node_modules/jquery/dist/jquery.min.js" type="text/javascript"></script>
     <script>
         function OnShiftRequestComplete(result) {
 
@@ -92,23 +97,23 @@
 
         function PopupDetails(e) {
             wardcode = document.getElementById('hidWardCode').value;
-            var PtNo = e.parentNode.parentNode.cells[1].childNodes[0].innerText;
-            var PtName = e.parentNode.parentNode.cells[3].childNodes[0].innerText;
-            var IpNo = e.parentNode.parentNode.cells[2].childNodes[0].innerText;
-            var ReqNo = e.firstElementChild.nextElementSibling.nextElementSibling.nextElementSibling.value;
-            var bdcode = document.getElementById("hidBedCode");
-            var rtcode = document.getElementById("hidRTCode");
-            var rccode = document.getElementById("hidRCCode");
-            var reqrtcode = document.getElementById("hidReqRtCode");
-            var reqrccode = document.getElementById("hidReqRcCode");
-            var occup_type = document.getElementById("hidOccupType");
-            var roomcatname = document.getElementById("hidRoomCatName");
-            var roomtypename = document.getElementById("HidRoomTypeName");
-            var reqbdcode = document.getElementById("hidRBedCode");
-            var reqnscode = document.getElementById("hidRNSCode");
-            var remarks = document.getElementById("hidRemarks");
-            var reqdate = document.getElementById("hidReqDate");
-            var rmslno = document.getElementById("hidRmSlno");
+            var PtNo = $.trim(e.cells[1].innerText);
+            var PtName = $.trim(e.cells[3].innerText);
+            var IpNo = $.trim(e.cells[2].innerText);
+            var ReqNo = $(e).find("[id*=_hidReqNo]")[0].value;
+            var bdcode = $(e).find("[id*=_hidBedCode]")[0];
+            var rtcode = $(e).find("[id*=_hidRTCode]")[0];
+            var rccode = $(e).find("[id*=_hidRCCode]")[0];
+            var reqrtcode = $(e).find("[id*=_hidReqRtCode]")[0];
+            var reqrccode = $(e).find("[id*=_hidReqRcCode]")[0];
+            var occup_type = $(e).find("[id*=_hidOccupType]")[0];
+            var roomcatname = $(e).find("[id*=_hidRoomCatName]")[0];
+            var roomtypename = $(e).find("[id*=_HidRoomTypeName]")[0];
+            var reqbdcode = $(e).find("[id*=_hidRBedCode]")[0];
+            var reqnscode = $(e).find("[id*=_hidRNSCode]")[0];
+            var remarks = $(e).find("[id*=_hidRemarks]")[0];
+            var reqdate = $(e).find("[id*=_hidReqDate]")[0];
+            var rmslno = $(e).find("[id*=_hidRmSlno]")[0];
             url = '../NS/NS_BedTransferandShift.aspx?PatCode=' + PtNo + '&PatName=' + PtName + '&IpNo=' + IpNo + '&ReqNo=' + ReqNo +
                 '&BdCode=' + bdcode.value + '&RtCode=' + rtcode.value + '&RcCode=' + rccode.value + '&ReqRtCode=' + reqrtcode.value +
                 '&ReqRcCode=' + reqrccode.value + '&OccupType=' + occup_type.value + '&RoomCatName=' + roomcatname.value +
@@ -125,6 +130,7 @@
     <form id="form1" runat="server">
         <asp:ScriptManager ID="ScriptManager1" runat="server">
         </asp:ScriptManager>
+        <input type="hidden" id="hidWardCode" value='<%: Session("OutletCode") %>' />
         <div id="SummaryDiv" style="height: 560px; padding: 2px; width: 100%; box-sizing: border-box">
             <asp:UpdateProgress ID="divLoadMessage" runat="server">
                 <ProgressTemplate>
@@ -135,7 +141,7 @@
             </asp:UpdateProgress>
             <div id="divMessage" class="divNormalMessage" style="display: none">
             </div>
-            <asp:UpdatePanel ID="UpdatePanel1" runat="server" style='height: 100%'>
+            <asp:UpdatePanel ID="UpdatePanel1" runat="server">
                 <ContentTemplate>
                     <div style="height: 97%; overflow: auto">
                         <asp:Repeater ID="RptItemDetails" runat="server">

@@ -1,0 +1,6 @@
+Namespace Cylaza.Sysatro.CAS.Domain
+
+    Public Class GeneralStoreBLL
+    End Class
+
+End Namespace
