@@ -9,7 +9,6 @@ Namespace Cylaza.Sysatro.CAS.Domain
         ' Appends the message as one line to the log file that the LogFile setting of web.config names.
         Public Sub AddToLogFile(ByVal message As String, ByVal ex As Exception, ByVal userCode As String, ByVal formName As String)
             Dim _path As String = HostingEnvironment.MapPath(ConfigurationManager.AppSettings("LogFile"))
-            Directory.CreateDirectory(Path.GetDirectoryName(_path))
             File.AppendAllText(_path, DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & message & Environment.NewLine)
         End Sub
 
