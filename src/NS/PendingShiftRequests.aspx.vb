@@ -8,7 +8,6 @@ Imports Cylaza.Sysatro.CAS.Domain
 Partial Class NS_PendingShiftRequests
     Inherits System.Web.UI.Page
 
-    Private _genfun As New genfunction
     Private _ipBll As New InPatientBLL
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -21,7 +20,6 @@ Partial Class NS_PendingShiftRequests
     Private Sub FillRepeater()
         Dim _dt As New DataTable
         Try
-            Dim objgeneralstorebll As New GeneralStoreBLL
             Dim _outletcode As String
             ' A missing OutletCode or HoCode session value throws here; the catch logs it and the
             ' repeater stays unbound.

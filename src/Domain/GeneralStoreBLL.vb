@@ -1,6 +1,0 @@
-Namespace Cylaza.Sysatro.CAS.Domain
-
-    Public Class GeneralStoreBLL
-    End Class
-
-End Namespace
